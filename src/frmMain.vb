@@ -111,6 +111,10 @@ Public Class frmMain
         Dim nWindowState As FormWindowState
         Dim sMessage As String = ""
 
+        ' Mono raises Load again when it recreates the window for a ShowInTaskbar change; the form
+        ' is set up once, as on Windows.
+        If oWatch IsNot Nothing Then Exit Sub
+
         nWindowState = FormWindowState.Normal
         bMinimize = False
 
@@ -186,6 +190,12 @@ Public Class frmMain
         ' Set the application's window state.
         Me.WindowState = nWindowState
 
+    End Sub
+
+    Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono keeps a WindowState set during Load without applying it; it takes effect once the
+        ' shown window is on the screen.
+        BeginInvoke(New MethodInvoker(Sub() Me.WindowState = oGlobal.appStartupWindowState))
     End Sub
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -897,7 +907,9 @@ Public Class frmMain
 #Region "Tray Events"
 
     Private Sub RestoreFromTray()
-        ' Restore the form from the tray.
+        ' Restore the form from the tray. Mono recreates the window for a ShowInTaskbar change,
+        ' and a window recreated minimized is not shown again, so the state is restored first.
+        Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
         TrayIcon.Visible = False
 

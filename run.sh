@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Starts Virtual Font Folder under Mono on the Windows stand-in, passing its arguments on
+# (for example /m to start minimized). Without a display it runs under Xvfb.
+set -e
+cd "$(dirname "$0")"
+dotnet build src -nologo -v q
+. stubs/windows.sh
+exe=src/bin/Debug/net48/VirtualFontFolder.exe
+if [ -n "$DISPLAY" ]; then
+    exec mono "$exe" "$@"
+fi
+exec xvfb-run -a mono "$exe" "$@"

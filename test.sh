@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Builds Virtual Font Folder and runs its tests under Mono on Xvfb, on the Windows stand-in
+# (stubs/), first installing from Debian what this machine lacks.
+set -e
+cd "$(dirname "$0")"
+missing=
+for p in mono-complete xvfb icewm xdotool x11-utils gcc fonts-dejavu-core fonts-freefont-otf; do
+    dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"
+done
+if [ -n "$missing" ]; then
+    apt-get update
+    DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends $missing
+fi
+. stubs/windows.sh
+xvfb-run -a bash -c 'icewm & dotnet test tests/VirtualFontFolder.Tests "$@"' test "$@"

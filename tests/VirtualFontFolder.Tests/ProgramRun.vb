@@ -1,0 +1,135 @@
+Imports System.Linq
+Imports System.Threading
+
+' The program's forms share one window system and its global settings: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program's own My.MyApplication, as its Main starts it, and runs test code on its
+''' thread through the main form. Every start runs on one long-lived thread, as a process has one
+''' main thread: Mono's window system hands some of its events to the thread that began it.
+''' </summary>
+Friend NotInheritable Class ProgramRun
+    Implements IDisposable
+
+    Private Shared ReadOnly Starts As Concurrent.BlockingCollection(Of Action) = StartUiThread()
+
+    Public ReadOnly Main As frmMain
+    Private _main As frmMain
+    Public App As My.MyApplication
+    Private ReadOnly _shown As New ManualResetEventSlim
+    Private ReadOnly _ended As New ManualResetEventSlim
+
+    Private Shared Function StartUiThread() As Concurrent.BlockingCollection(Of Action)
+        Dim queue As New Concurrent.BlockingCollection(Of Action)
+        Dim t As New Thread(Sub()
+                                For Each start As Action In queue.GetConsumingEnumerable()
+                                    start()
+                                Next
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        Return queue
+    End Function
+
+    Public Sub New(ByVal ParamArray args() As String)
+        Starts.Add(Sub()
+                       ' A new start gets a new My.Application, as a new process would.
+                       GetType(My.MyProject.ThreadSafeObjectProvider(Of My.MyApplication)) _
+                           .GetField("m_ThreadStaticValue", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static) _
+                           .SetValue(Nothing, Nothing)
+                       App = My.MyProject.Application
+                       AddHandler Application.Idle, AddressOf Idle
+                       Try
+                           App.Run(args)
+                       Catch ex As Exception
+                           Console.Error.WriteLine(ex)
+                       Finally
+                           RemoveHandler Application.Idle, AddressOf Idle
+                           _ended.Set()
+                       End Try
+                   End Sub)
+        _shown.Wait(20000)
+        Main = _main
+        Settle()
+    End Sub
+
+    ''' <summary>The message loop has nothing left to do once the main window is up.</summary>
+    Private Sub Idle(ByVal sender As Object, ByVal e As EventArgs)
+        Dim form As frmMain = Application.OpenForms.OfType(Of frmMain).LastOrDefault()
+        If form IsNot Nothing AndAlso form.Visible AndAlso form.IsHandleCreated AndAlso Not form.IsDisposed Then
+            _main = form
+            _shown.Set()
+        End If
+    End Sub
+
+    Public ReadOnly Property Log() As String
+        Get
+            Return Ui(Function() Main.txtLog.Text)
+        End Get
+    End Property
+
+    Public Sub Ui(ByVal action As Action)
+        Main.Invoke(action)
+    End Sub
+
+    Public Function Ui(Of T)(ByVal func As Func(Of T)) As T
+        Return CType(Main.Invoke(func), T)
+    End Function
+
+    ''' <summary>Lets the window manager's answers arrive.</summary>
+    Public Sub Settle()
+        Ui(Sub() Application.DoEvents())
+        Thread.Sleep(500)
+        Ui(Sub() Application.DoEvents())
+    End Sub
+
+    ''' <summary>Starts an action that opens a modal window, and returns that window.</summary>
+    Public Function Opens(Of T As Form)(ByVal action As Action) As T
+        Main.BeginInvoke(action)
+        Return WaitFor(Function() OpenForm(Of T)())
+    End Function
+
+    ''' <summary>Answers the message box that is open and returns its text.</summary>
+    Public Function AnswerMessage(ByVal answer As DialogResult) As String
+        Dim box As Form = WaitFor(Function() OpenForm(Of Form)("MessageBoxForm"))
+        Dim text As String = CStr(box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+        box.Invoke(Sub() box.DialogResult = answer)
+        WaitFor(Function() box.IsDisposed OrElse Not box.Visible)
+        Return text
+    End Function
+
+    Public Sub WaitForLog(ByVal text As String, Optional ByVal seconds As Integer = 20)
+        WaitFor(Function() Log.Contains(text), seconds)
+    End Sub
+
+    Public Shared Function OpenForm(Of T As Form)(Optional ByVal typeName As String = Nothing) As T
+        Try
+            Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed AndAlso (typeName Is Nothing OrElse f.GetType.Name = typeName))
+        Catch ex As InvalidOperationException
+            Return Nothing
+        End Try
+    End Function
+
+    Public Shared Function WaitFor(Of T)(ByVal found As Func(Of T), Optional ByVal seconds As Integer = 20) As T
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do
+            Dim value As T = found()
+            If value IsNot Nothing AndAlso Not value.Equals(False) Then Return value
+            If Now > until Then Throw New TimeoutException("Waited in vain " & seconds & " s.")
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>Closes the main window, as Application > Exit does, and waits for the end.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            If Not _ended.IsSet Then Main.BeginInvoke(New Action(AddressOf Main.Close))
+        Catch ex As InvalidOperationException
+            ' The test has closed it already.
+        End Try
+        _ended.Wait(20000)
+    End Sub
+
+End Class
