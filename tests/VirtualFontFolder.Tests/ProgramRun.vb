@@ -16,6 +16,7 @@ Friend NotInheritable Class ProgramRun
 
     Public ReadOnly Main As frmMain
     Private _main As frmMain
+    Public SplashShown As Boolean
     Public App As My.MyApplication
     Private ReadOnly _shown As New ManualResetEventSlim
     Private ReadOnly _ended As New ManualResetEventSlim
@@ -41,6 +42,8 @@ Friend NotInheritable Class ProgramRun
                            .SetValue(Nothing, Nothing)
                        App = My.MyProject.Application
                        AddHandler Application.Idle, AddressOf Idle
+                       ' Startup comes after the splash screen is shown, before the main form.
+                       AddHandler App.Startup, Sub() SplashShown = App.SplashScreen IsNot Nothing AndAlso App.SplashScreen.Visible
                        Try
                            App.Run(args)
                        Catch ex As Exception

@@ -15,6 +15,7 @@ Public Class StartTests
             Assert.Contains("Unlicensed evaluation copy", log)
             Assert.Contains("User specific configuration file: True", log)
             Assert.True(run.Ui(Function() run.Main.Visible))
+            Assert.True(run.SplashShown)
 
             Dim raise As Boolean = False
             AddHandler run.App.StartupNextInstance, Sub(sender, e) raise = e.BringToForeground
