@@ -9,4 +9,5 @@ exe=src/bin/Debug/net48/VirtualFontFolder.exe
 if [ -n "$DISPLAY" ]; then
     exec mono "$exe" "$@"
 fi
-exec xvfb-run -a mono "$exe" "$@"
+# IceWM, where installed, is the window manager, taskbar and tray.
+exec xvfb-run -a bash -c 'command -v icewm >/dev/null && icewm & exec mono "$@"' run "$exe" "$@"

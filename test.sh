@@ -11,5 +11,7 @@ if [ -n "$missing" ]; then
     apt-get update
     DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends $missing
 fi
+# The tests install fonts: into a Fonts folder and a machine registry of their own.
+export VFF_FONTS_FOLDER=$(mktemp -d) MONO_REGISTRY_PATH=$(mktemp -d)
 . stubs/windows.sh
 xvfb-run -a bash -c 'icewm & dotnet test tests/VirtualFontFolder.Tests "$@"' test "$@"

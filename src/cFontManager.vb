@@ -779,7 +779,9 @@ funcexit:
                 regkey = Registry.LocalMachine.OpenSubKey _
                     ("software\microsoft\windows nt\currentversion\fonts", True)
             Case FontType.Type1
-                regkey = Registry.LocalMachine.OpenSubKey(_Type1FontRegKey, True)
+                ' The same key that AddFontRegistryEntry writes to.
+                regkey = Registry.LocalMachine.OpenSubKey _
+                    ("software\microsoft\windows nt\currentversion\type 1 installer\type 1 fonts", True)
         End Select
 
         If IsNothing(regkey) Then

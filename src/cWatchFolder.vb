@@ -64,8 +64,8 @@ Public Class cWatchFolder
     Set(ByVal value As String)
       ' Changing the folder stops watching and does not restart it. StartWatch must be called
       ' again.
-      If Right(value, 1) <> "\" Then
-        value = value & "\"
+      If Right(value, 1) <> Path.DirectorySeparatorChar Then
+        value = value & Path.DirectorySeparatorChar
       End If
       If _watching Then
         StopWatch()

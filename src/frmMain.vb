@@ -120,8 +120,9 @@ Public Class frmMain
 
         SetLicenseCosmetics()
 
-        ' Create the watch object.
+        ' Create the watch object. Its events are raised on this form's thread.
         oWatch = New cWatchFolder(sRemoteFolder)
+        oWatch.oWatch.SynchronizingObject = Me
 
         ' Restore the saved settings.
         RestoreSettings()
@@ -1046,8 +1047,9 @@ Public Class frmMain
     Private Sub tmrWatching_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrWatching.Tick
         ' The watcher object still reports Watching, but its inner watcher has stopped raising
         ' events. That case is treated as the folder being unavailable, and monitoring stops. The
-        ' check runs once a second.
-        If oWatch.Watching And Not oWatch.oWatch.EnableRaisingEvents Then
+        ' check runs once a second. Mono's watcher raises no error when the folder goes away, so a
+        ' missing folder counts as unavailable too.
+        If oWatch.Watching And (Not oWatch.oWatch.EnableRaisingEvents Or Not My.Computer.FileSystem.DirectoryExists(oWatch.Folder)) Then
             lblWatching.Text = "fsw events disabled"
             UpdateLog("The watched folder is not available.")
             StopMonitor()

@@ -89,9 +89,9 @@ Friend NotInheritable Class ProgramRun
     End Sub
 
     ''' <summary>Starts an action that opens a modal window, and returns that window.</summary>
-    Public Function Opens(Of T As Form)(ByVal action As Action) As T
+    Public Function Opens(Of T As Form)(ByVal action As Action, Optional ByVal typeName As String = Nothing) As T
         Main.BeginInvoke(action)
-        Return WaitFor(Function() OpenForm(Of T)())
+        Return WaitFor(Function() OpenForm(Of T)(typeName))
     End Function
 
     ''' <summary>Answers the message box that is open and returns its text.</summary>

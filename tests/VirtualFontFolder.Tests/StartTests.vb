@@ -63,10 +63,10 @@ Public Class StartTests
     Public Sub ExitSavesPlacementAndLogVisibilityForTheNextStart()
         Dim bounds As Rectangle
         Using run As New ProgramRun()
-            run.Ui(Sub()
-                       run.Main.SetBounds(100, 120, 600, 450)
-                       run.Main.cmdDetails.PerformClick()
-                   End Sub)
+            run.Ui(Sub() run.Main.SetBounds(100, 120, 600, 450))
+            run.Settle()
+            run.Ui(Sub() run.Main.cmdDetails.PerformClick())
+            run.Settle()
             bounds = run.Ui(Function() run.Main.Bounds)
             run.Ui(Sub() run.Main.mnuAppExit.PerformClick())
         End Using
