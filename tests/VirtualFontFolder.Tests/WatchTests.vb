@@ -148,6 +148,7 @@ Public Class WatchTests
             Drop(TrueTypeFont)
             DropPfm("Lonely", "Lonely-Regular")
             Dim gone As String = Drop(OpenTypeFont)
+            run.WaitForLog("New file: " & gone)
             IO.File.Delete(gone)
             run.WaitForLog("Uninstall: Win32 API RemoveFontResource() error.")
             Dim log As String = run.Log
