@@ -10,4 +10,4 @@ if [ -n "$DISPLAY" ]; then
     exec mono "$exe" "$@"
 fi
 # IceWM, where installed, is the window manager, taskbar and tray.
-exec xvfb-run -a bash -c 'command -v icewm >/dev/null && icewm & exec mono "$@"' run "$exe" "$@"
+exec xvfb-run -a -s '-screen 0 1280x1024x24' bash -c 'command -v icewm >/dev/null && icewm & exec mono "$@"' run "$exe" "$@"

@@ -14,4 +14,4 @@ fi
 # The tests install fonts: into a Fonts folder and a machine registry of their own.
 export VFF_FONTS_FOLDER=$(mktemp -d) MONO_REGISTRY_PATH=$(mktemp -d)
 . stubs/windows.sh
-xvfb-run -a bash -c 'icewm & dotnet test tests/VirtualFontFolder.Tests "$@"' test "$@"
+xvfb-run -a -s '-screen 0 1280x1024x24' bash -c 'icewm & dotnet test tests/VirtualFontFolder.Tests "$@"' test "$@"

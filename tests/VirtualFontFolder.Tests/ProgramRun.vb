@@ -91,7 +91,10 @@ Friend NotInheritable Class ProgramRun
     ''' <summary>Starts an action that opens a modal window, and returns that window.</summary>
     Public Function Opens(Of T As Form)(ByVal action As Action, Optional ByVal typeName As String = Nothing) As T
         Main.BeginInvoke(action)
-        Return WaitFor(Function() OpenForm(Of T)(typeName))
+        Dim window As T = WaitFor(Function() OpenForm(Of T)(typeName))
+        ' The window manager places and activates it.
+        Thread.Sleep(1000)
+        Return window
     End Function
 
     ''' <summary>Answers the message box that is open and returns its text.</summary>
@@ -102,6 +105,24 @@ Friend NotInheritable Class ProgramRun
         WaitFor(Function() box.IsDisposed OrElse Not box.Visible)
         Return text
     End Function
+
+    ''' <summary>
+    ''' Clicks the middle of a control with the mouse, through xdotool, once the window manager has
+    ''' placed its window.
+    ''' </summary>
+    Public Shared Sub Click(ByVal control As Control)
+        Dim where As Func(Of Point) = Function() CType(control.Invoke(Function() control.PointToScreen(New Point(control.Width \ 2, control.Height \ 2))), Point)
+        Dim p As Point = where()
+        Do
+            Thread.Sleep(300)
+            Dim now As Point = where()
+            If now = p Then Exit Do
+            p = now
+        Loop
+        Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} click 1", p.X, p.Y)) With {.UseShellExecute = False}).WaitForExit()
+        ' A call onto the program's thread before it has taken the click can lose the click.
+        Thread.Sleep(1000)
+    End Sub
 
     Public Sub WaitForLog(ByVal text As String, Optional ByVal seconds As Integer = 20)
         WaitFor(Function() Log.Contains(text), seconds)
