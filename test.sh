@@ -11,7 +11,7 @@ if [ -n "$missing" ]; then
     apt-get update
     DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends $missing
 fi
-# The tests install fonts: into a Fonts folder and a machine registry of their own.
-export VFF_FONTS_FOLDER=$(mktemp -d) MONO_REGISTRY_PATH=$(mktemp -d)
+# The tests install fonts and save settings: into folders and a machine registry of their own.
+export VFF_FONTS_FOLDER=$(mktemp -d) MONO_REGISTRY_PATH=$(mktemp -d) XDG_CONFIG_HOME=$(mktemp -d)
 . stubs/windows.sh
 xvfb-run -a -s '-screen 0 1280x1024x24' bash -c 'icewm & dotnet test tests/VirtualFontFolder.Tests "$@"' test "$@"

@@ -19,7 +19,7 @@ Friend NotInheritable Class ProgramRun
     Public SplashShown As Boolean
     Public App As My.MyApplication
     Private ReadOnly _shown As New ManualResetEventSlim
-    Private ReadOnly _ended As New ManualResetEventSlim
+    Public ReadOnly Ended As New ManualResetEventSlim
 
     Private Shared Function StartUiThread() As Concurrent.BlockingCollection(Of Action)
         Dim queue As New Concurrent.BlockingCollection(Of Action)
@@ -50,7 +50,7 @@ Friend NotInheritable Class ProgramRun
                            Console.Error.WriteLine(ex)
                        Finally
                            RemoveHandler Application.Idle, AddressOf Idle
-                           _ended.Set()
+                           Ended.Set()
                        End Try
                    End Sub)
         _shown.Wait(20000)
@@ -149,11 +149,11 @@ Friend NotInheritable Class ProgramRun
     ''' <summary>Closes the main window, as Application > Exit does, and waits for the end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
-            If Not _ended.IsSet Then Main.BeginInvoke(New Action(AddressOf Main.Close))
+            If Not Ended.IsSet Then Main.BeginInvoke(New Action(AddressOf Main.Close))
         Catch ex As InvalidOperationException
             ' The test has closed it already.
         End Try
-        _ended.Wait(20000)
+        Ended.Wait(20000)
     End Sub
 
 End Class

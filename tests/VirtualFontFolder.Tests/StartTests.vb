@@ -19,7 +19,7 @@ Public Class StartTests
 
             Dim raise As Boolean = False
             AddHandler run.App.StartupNextInstance, Sub(sender, e) raise = e.BringToForeground
-            Dim second As Process = Start()
+            Dim second As Process = Desktop.Start()
             Assert.True(second.WaitForExit(30000))
             Assert.Equal(0, second.ExitCode)
             ProgramRun.WaitFor(Function() raise)
@@ -28,36 +28,16 @@ Public Class StartTests
 
     <Fact>
     Public Sub SlashMStartsMinimizedToTheTray()
-        ' A process of its own: a window that Mono has recreated in the tray outlives the run.
-        Dim before As String = Output("xdotool", "search --name ""Virtual Font Folder""")
-        Using program As Process = Start("/M")
+        Dim before() As String = Desktop.Windows()
+        Using program As Process = Desktop.Start("/M")
             Try
-                ProgramRun.WaitFor(Function()
-                                       Dim state As String = ""
-                                       For Each id As String In Output("xdotool", "search --name ""Virtual Font Folder""").Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
-                                           If Not before.Contains(id) Then state &= Output("xprop", "-id " & id & " WM_STATE _NET_WM_STATE")
-                                       Next
-                                       Return state.Contains("Iconic") AndAlso state.Contains("_NET_WM_STATE_SKIP_TASKBAR")
-                                   End Function)
+                Desktop.WaitForWindow(before, Function(state) state.Contains("Iconic") AndAlso state.Contains("_NET_WM_STATE_SKIP_TASKBAR"))
             Finally
                 program.Kill()
+                program.WaitForExit()
             End Try
         End Using
     End Sub
-
-    ''' <summary>Starts the built program in a process of its own.</summary>
-    Friend Shared Function Start(ByVal ParamArray args() As String) As Process
-        Return Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VirtualFontFolder.exe") & """ " & String.Join(" ", args)) With {.UseShellExecute = False})
-    End Function
-
-    Private Shared Function Output(ByVal program As String, ByVal args As String) As String
-        Dim info As New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(info)
-            Dim text As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
 
     <Fact>
     Public Sub ExitSavesPlacementAndLogVisibilityForTheNextStart()
