@@ -5,6 +5,8 @@ set -e
 cd "$(dirname "$0")"
 dotnet build src -nologo -v q
 . stubs/windows.sh
+# The help file opens in Debian's xchm, through the viewer stand-in.
+export MONO_HELP_VIEWER="$PWD/stubs/helpviewer.sh"
 exe=src/bin/Debug/net48/VirtualFontFolder.exe
 if [ -n "$DISPLAY" ]; then
     exec mono "$exe" "$@"
