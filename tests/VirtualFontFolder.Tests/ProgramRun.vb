@@ -1,4 +1,3 @@
-Imports System.Linq
 Imports System.Threading
 
 ' The program's forms share one window system and its global settings: one test at a time.
