@@ -4,7 +4,7 @@
 set -e
 cd "$(dirname "$0")"
 missing=
-for p in mono-complete xvfb icewm xdotool x11-utils gcc fp-utils fonts-dejavu-core fonts-freefont-otf; do
+for p in mono-complete xvfb xauth icewm xdotool x11-utils gcc fp-utils fonts-dejavu-core fonts-freefont-otf; do
     dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"
 done
 if [ -n "$missing" ]; then
