@@ -5,8 +5,6 @@
 ''' </summary>
 Friend Module Desktop
 
-    Public Const Title As String = "Virtual Font Folder"
-
     Public Function Start(ByVal ParamArray args() As String) As Process
         Return Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VirtualFontFolder.exe") & """ " & String.Join(" ", args)) With {.UseShellExecute = False})
     End Function
@@ -20,9 +18,9 @@ Friend Module Desktop
         End Using
     End Function
 
-    ''' <summary>The ids of the windows with the program's title.</summary>
+    ''' <summary>The ids of the windows with the program's title, which frmMain takes from oGlobal.</summary>
     Public Function Windows() As String()
-        Return Output("xdotool", "search --name """ & Title & """").Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
+        Return Output("xdotool", "search --name """ & oGlobal.appName & """").Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     ''' <summary>The window manager's state of a window: WM_STATE and _NET_WM_STATE.</summary>

@@ -118,7 +118,7 @@ Friend NotInheritable Class ProgramRun
             If now = p Then Exit Do
             p = now
         Loop
-        Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} click 1", p.X, p.Y)) With {.UseShellExecute = False}).WaitForExit()
+        Desktop.Output("xdotool", String.Format("mousemove {0} {1} click 1", p.X, p.Y))
         ' A call onto the program's thread before it has taken the click can lose the click.
         Thread.Sleep(1000)
     End Sub

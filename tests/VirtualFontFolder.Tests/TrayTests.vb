@@ -2,19 +2,7 @@
 ''' Job 10: minimizing to the tray, and the tray icon's double-click and menu.
 ''' </summary>
 Public Class TrayTests
-    Implements IDisposable
-
-    Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "vff-tray-" & Guid.NewGuid.ToString("N"))
-
-    Public Sub New()
-        oGlobal.Settings.RestoreDefaults()
-        Directory.CreateDirectory(_folder)
-        oGlobal.Settings.SetValue(SettingKey.RemoteFolder, _folder)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(_folder, True)
-    End Sub
+    Inherits WatchedFolder
 
     <Fact>
     Public Sub TrayMenuTogglesTheWatchOpensAndExits()

@@ -6,21 +6,10 @@ Imports Microsoft.Win32
 ''' Fonts folder and registry.
 ''' </summary>
 Public Class WatchTests
-    Implements IDisposable
+    Inherits WatchedFolder
 
     Private Const TrueTypeFont As String = "/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf"
     Private Const OpenTypeFont As String = "/usr/share/fonts/opentype/freefont/FreeSans.otf"
-    Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "vff-watch-" & Guid.NewGuid.ToString("N"))
-
-    Public Sub New()
-        oGlobal.Settings.RestoreDefaults()
-        Directory.CreateDirectory(_folder)
-        oGlobal.Settings.SetValue(SettingKey.RemoteFolder, _folder)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Directory.Exists(_folder) Then Directory.Delete(_folder, True)
-    End Sub
 
     Private Shared Function FontsKey(Optional ByVal type1 As Boolean = False) As RegistryKey
         Return Registry.LocalMachine.OpenSubKey("software\microsoft\windows nt\currentversion\" & If(type1, "type 1 installer\type 1 fonts", "fonts"))
