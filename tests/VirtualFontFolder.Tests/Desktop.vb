@@ -30,7 +30,7 @@ Friend Module Desktop
 
     ''' <summary>Waits for a window that is not among those given and whose state passes the test.</summary>
     Public Function WaitForWindow(ByVal before() As String, ByVal test As Func(Of String, Boolean)) As String
-        Return ProgramRun.WaitFor(Function() Windows().FirstOrDefault(Function(id) Not before.Contains(id) AndAlso test(State(id))))
+        Return ProgramRun.WaitFor(Function() Windows().FirstOrDefault(Function(id) Not before.Contains(id) AndAlso test(State(id))), 60)
     End Function
 
 End Module

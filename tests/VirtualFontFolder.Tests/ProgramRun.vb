@@ -52,7 +52,8 @@ Friend NotInheritable Class ProgramRun
                            Ended.Set()
                        End Try
                    End Sub)
-        _shown.Wait(20000)
+        ' A first start on a new machine fills Mono's and the fonts' caches, and takes a while.
+        If Not _shown.Wait(60000) Then Throw New TimeoutException("The main window did not show.")
         Main = _main
         Settle()
     End Sub
