@@ -53,7 +53,8 @@ Friend NotInheritable Class ProgramRun
                        End Try
                    End Sub)
         ' A first start on a new machine fills Mono's and the fonts' caches, and takes a while.
-        If Not _shown.Wait(60000) Then Throw New TimeoutException("The main window did not show.")
+        WaitHandle.WaitAny(New WaitHandle() {_shown.WaitHandle, Ended.WaitHandle}, 60000)
+        If Not _shown.IsSet Then Throw New TimeoutException(If(Ended.IsSet, "The program ended, or handed over to a running one, before its main window showed.", "The main window did not show."))
         Main = _main
         Settle()
     End Sub
