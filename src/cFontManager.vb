@@ -43,7 +43,6 @@ Public Class cFontManager
     ''' </summary>
     Private _FontsFolder As String = ""
     Private _FontType As FontType = FontType.Unknown
-    Private _Type1FontRegKey As String
     Private _IniEntry As String = ""
     Private _IniValue As String = ""
 
@@ -56,14 +55,6 @@ Public Class cFontManager
 
     Public Sub New()
         _FontsFolder = GetSystemFontsFolder()
-        ' On any platform other than these two, _Type1FontRegKey stays Nothing.
-        Select Case Environment.OSVersion.Platform
-            Case PlatformID.Win32Windows
-                _Type1FontRegKey = "SOFTWARE\Microsoft\Windows\CurrentVersion\Type 1 Installer\Type 1 Fonts"
-            Case PlatformID.Win32NT
-                _Type1FontRegKey = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Type 1 Installer\Type 1 Fonts"
-        End Select
-
     End Sub
 
     ''' <summary>
