@@ -11,7 +11,7 @@ Public Class SettingDefaults
         New String() {SettingKey.RemoteFolder.ToString, ""},
         New String() {SettingKey.MainWindowPlacement.ToString, "0,0,0,0"},
         New String() {SettingKey.MonitorOnStartup.ToString, "False"},
-        New String() {SettingKey.FileExtensions.ToString, "OTF, TTF, PFM, PFB"},
+        New String() {SettingKey.FileExtensions.ToString, "OTF, TTF, TTC, PFM, PFB"},
         New String() {SettingKey.MinimizeToTray.ToString, "True"},
         New String() {SettingKey.StartMinimized.ToString, "False"},
         New String() {SettingKey.ShowDetails.ToString, "True"},

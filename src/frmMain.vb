@@ -131,7 +131,7 @@ Public Class frmMain
         If sFileExtensions.ToUpper.IndexOf("OTF") = -1 Then
             ' A list without "OTF" is replaced with this default and saved, so the check passes on
             ' the next start.
-            sFileExtensions = "OTF, TTF, PFM, PFB"
+            sFileExtensions = "OTF, TTF, TTC, PFM, PFB"
             oGlobal.Settings.SetValue(SettingKey.FileExtensions, sFileExtensions)
         End If
 
