@@ -11,8 +11,8 @@ Imports Microsoft.Win32
 Public Class cFontManager
 
     'p/invoke to make add/remove font resource API calls
-    Private Declare Function AddFontResource Lib "gdi32" Alias "AddFontResourceA" (ByVal lpszFileName As String) As Long
-    Private Declare Function RemoveFontResource Lib "gdi32" Alias "RemoveFontResourceA" (ByVal lpFileName As String) As Long
+    Private Declare Function AddFontResource Lib "gdi32" Alias "AddFontResourceA" (ByVal lpszFileName As String) As Integer
+    Private Declare Function RemoveFontResource Lib "gdi32" Alias "RemoveFontResourceA" (ByVal lpFileName As String) As Integer
 
     'p/invoke to broadcast a font change to the system
     'from Microsoft KB article# Q84276
@@ -344,6 +344,12 @@ Public Class cFontManager
         _FontFile = Path.GetFileName(_FontFile)
         _FontFile = Path.Combine(_FontsFolder, _FontFile)
 
+        ' The copy and move options write the files into _TargetFolder under the same names.
+        If Not String.IsNullOrEmpty(_TargetFolder) Then
+            TargetFolderMetricFile = Path.Combine(_TargetFolder, Path.GetFileName(_MetricFile))
+            TargetFolderFontFile = Path.Combine(_TargetFolder, Path.GetFileName(_FontFile))
+        End If
+
         If bUninstall = True Then
             ' Must match the "pfm|pfb" string built at install time, or Windows will not find the
             ' loaded resource.
@@ -445,7 +451,7 @@ Public Class cFontManager
                             result.ResultCode = fmResultCode.CopyError
                             result.ResultMessage = ex.Message
                         End Try
-                    Case FontUninstallTargetOption.nMoveFonts
+                    Case FontUninstallTargetOption.nMoveFonts, FontUninstallTargetOption.nMoveOnly
                         Try
                             If _MetricFile.ToLower <> TargetFolderMetricFile.ToLower Then
                                 'these lines of code overwrite any existing font files
@@ -500,7 +506,8 @@ Public Class cFontManager
 
 
     ''' <summary>
-    ''' Always works on the copy in the fonts folder, whatever folder sFontFile names.
+    ''' Deletes the copy in the fonts folder. A font installed with bCopyToFontsFolder off is
+    ''' released from sFontFile itself, which is left in place.
     ''' </summary>
     Public Function UninstallTrueType() As FontManagerResult
         Dim result As New FontManagerResult
@@ -517,7 +524,7 @@ Public Class cFontManager
         UnregisterFont = Path.GetFileName(_FontFile)
         UnregisterFont = Path.Combine(_FontsFolder, UnregisterFont)
 
-        lResource1 = RemoveFontResource(UnregisterFont)
+        lResource1 = RemoveFontResource(If(_CopyToFontsFolder, UnregisterFont, _FontFile))
 
         bResource = (lResource1 > 0) Or (lResource2 > 0)
 
@@ -529,8 +536,8 @@ Public Class cFontManager
 
         'delete the font file from the fonts folder
         If bResource Then
-            ' When the file is already gone, bFile stays False, so the registry step below is
-            ' skipped.
+            ' When the copy is already gone, bFile stays False, so the registry step below is
+            ' skipped, unless the font was never copied.
             If File.Exists(UnregisterFont) Then
                 If (File.GetAttributes(UnregisterFont) And _
                     (FileAttributes.ReadOnly Or FileAttributes.Hidden Or FileAttributes.System) <> 0) Then
@@ -551,8 +558,8 @@ Public Class cFontManager
         End If
 
         'remove entry in fonts registry area
-        If bFile Then
-            ' Removes the first fonts value whose data contains this file name.
+        If bFile Or Not _CopyToFontsFolder Then
+            ' Removes the first fonts value whose data names this file.
             bReg = RemoveFontRegistryEntry(Path.GetFileName(_FontFile), _FontType)
             If Not bReg Then
                 result.ResultCode = fmResultCode.ApiRegistryError
@@ -656,13 +663,14 @@ Public Class cFontManager
 
         subKey = localKey.OpenSubKey("software\microsoft\windows\currentversion\explorer\shell folders")
         result = CStr(subKey.GetValue("Fonts"))
+        subKey.Close()
 
         Return result
     End Function
 
     ''' <summary>
     ''' For Type 1, the file name must equal one element of a multi-string value, ignoring case. For
-    ''' other types it only has to appear inside the value data, so "sans.ttf" also matches
+    ''' other types it must equal the file name part of the value data, so "sans.ttf" does not match
     ''' "opensans.ttf".
     ''' </summary>
     Private Function IsFontInstalled(ByVal pFontFile As String) As Boolean
@@ -699,7 +707,7 @@ Public Class cFontManager
                     End If
                 Case Else
                     valueData = key.GetValue(value).ToString.ToLower
-                    If valueData.IndexOf(fontname) > -1 Then
+                    If Path.GetFileName(valueData) = fontname Then
                         bIsInstalled = True
                         GoTo funcexit
                     End If
@@ -746,9 +754,9 @@ funcexit:
     End Function
 
     ''' <summary>
-    ''' Deletes the first value whose data contains the file name, ignoring case. Type 1 data is
-    ''' joined with commas before the search. Returns False when the key cannot be opened, the type
-    ''' is not handled, or no value matched.
+    ''' Deletes the first value whose data names the file, ignoring case: the file name part of the
+    ''' data, or for Type 1 one element of the multi-string. Returns False when the key cannot be
+    ''' opened, the type is not handled, or no value matched.
     ''' </summary>
     Private Function RemoveFontRegistryEntry(ByVal pFontfile As String, ByVal pFontType As FontType) As Boolean
         Dim result As Boolean = False
@@ -766,7 +774,7 @@ funcexit:
         retkeyval = ""
 
         Select Case pFontType
-            Case FontType.TrueType, FontType.OpenType, FontType.TrueTypeCollection
+            Case FontType.TrueType, FontType.OpenType, FontType.TrueTypeCollection, FontType.Unknown
                 regkey = Registry.LocalMachine.OpenSubKey _
                     ("software\microsoft\windows nt\currentversion\fonts", True)
             Case FontType.Type1
@@ -784,15 +792,15 @@ funcexit:
         For Each val In valnames
             regkeyval = ""
             Select Case pFontType
-                Case FontType.TrueType, FontType.OpenType, FontType.TrueTypeCollection
-                    regkeyval = regkey.GetValue(val).ToString.ToLower
+                Case FontType.TrueType, FontType.OpenType, FontType.TrueTypeCollection, FontType.Unknown
+                    regkeyval = Path.GetFileName(regkey.GetValue(val).ToString.ToLower)
                 Case FontType.Type1
                     a = regkey.GetValue(val)
                     regkeyval = StringArrayToString(CType(a, String()), ",")
                     regkeyval = regkeyval.ToLower
             End Select
 
-            If regkeyval.IndexOf(fontname.ToLower) > -1 Then
+            If ("," & regkeyval & ",").IndexOf("," & fontname.ToLower & ",") > -1 Then
                 retkeyval = val
                 GoTo funcexit
             End If

@@ -390,10 +390,11 @@ Public Class cTrueTypeInfo
             Return m_FileNameTTF
         End Get
         Set(ByVal Value As String)
-            ' Cleared first so a rejected path leaves TrueTypeFile empty. For an empty or missing
-            ' path VerifyFormat is not called, and ValidTrueTypeFile and FileFormat keep their
-            ' earlier values. A Nothing value throws at Trim, outside the Try.
+            ' Cleared first so a rejected path leaves TrueTypeFile empty and ValidTrueTypeFile
+            ' False. For an empty or missing path VerifyFormat is not called, and FileFormat keeps
+            ' its earlier value. A Nothing value throws at Trim, outside the Try.
             m_FileNameTTF = ""
+            m_ValidFontFile = False
             If Value.Trim.Length = 0 Then Exit Property
             Try
                 If Not (File.Exists(Value)) Then
@@ -679,9 +680,7 @@ Public Class cTrueTypeInfo
         End If
 
         If GetFontInfo.Length > 0 Then
-            ' Drops one trailing '?', which the UTF-16 conversion in RefreshFontInfo can leave
-            ' from the extra byte read after each string. A '?' that really ends the text is
-            ' removed as well.
+            ' Drops one trailing '?'. A '?' that really ends the text is removed as well.
             If Right$(GetFontInfo, 1) = "?" Then
                 GetFontInfo = Left$(GetFontInfo, GetFontInfo.Length - 1)
             End If
@@ -735,8 +734,15 @@ Public Class cTrueTypeInfo
         FileOpen(CN, m_FileNameTTF, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
         FileLength = LOF(CN)
 
-        'Offset table always occurs at start of file
-        FileGet(CN, Offset)
+        'Offset table occurs at start of file; in a collection, where the 12-byte header and
+        'the first font's offset (at byte 13) put it
+        If m_FileFormat = FontFileFormat.fmtTrueTypeCollection Then
+            Dim FirstFont As Integer
+            FileGet(CN, FirstFont, 13)
+            FileGet(CN, Offset, CInt(ToLittleEndianL(FirstFont)) + 1)
+        Else
+            FileGet(CN, Offset)
+        End If
         ' The file is big-endian and the fields are filled little-endian, so each field used is
         ' swapped first. NumberOfTables is a Short, so a count above 32767 turns negative and is
         ' rejected below. Example: 10 tables need 12 + 160 = 172 bytes.
@@ -759,7 +765,7 @@ Public Class cTrueTypeInfo
         For REC = 0 To Offset.NumberOfTables - 1
             With Table(REC)
                 ' The loop stops at the head entry, so Length is converted only for entries up to
-                ' it; the OS/2 case below compares Length with 78, 86 and 96 as converted here.
+                ' it; the OS/2 case below compares Length with 78, 86, 96 and 100 as converted here.
                 .Length = CInt(ToLittleEndianL(.Length))
                 If Table(REC).Tag.ToLower() = "head" Then
                     'File offset of the table: update endianness
@@ -845,21 +851,16 @@ Public Class cTrueTypeInfo
                                 ' failing this check leaves its m_Strings slot as Nothing.
                                 If m_NameRecs(STRG).StringLength > 0 AndAlso NAME_OFFSET >= 0 AndAlso _
                                         NAME_OFFSET + CLng(m_NameRecs(STRG).StringLength) <= FileLength Then
-                                    ' ReDim takes an upper bound, so zb holds StringLength + 1
-                                    ' bytes, and one byte past the string is read too.
-                                    ReDim zb(m_NameRecs(STRG).StringLength)
+                                    ' ReDim takes an upper bound, so zb holds StringLength
+                                    ' bytes.
+                                    ReDim zb(m_NameRecs(STRG).StringLength - 1)
                                     FileGet(CN, zb, NAME_OFFSET + 1)
-                                    ' Taken as UTF-16 big-endian only when the first byte is zero,
-                                    ' which holds for a first character below U+0100; other
-                                    ' strings are decoded with the ANSI code page.
-                                    If zb(0) = 0 Then
+                                    ' Windows-platform strings are UTF-16 big-endian, as are
+                                    ' others whose first byte is zero; the rest are decoded with
+                                    ' the ANSI code page.
+                                    If zb(0) = 0 OrElse m_NameRecs(STRG).PlatformID = PlatformWindows Then
                                         'Win 3.1+ Unicode? "T.h.e. .Q.u.i.c.k. .B.r.o.w.n..."
-                                        zb = System.Text.Encoding.Convert(System.Text.Encoding.BigEndianUnicode, System.Text.Encoding.Default, zb)
-                                        ' Characters the ANSI code page cannot hold become '?'.
-                                        ' With the extra byte the UTF-16 data has an odd length,
-                                        ' so its last unit is incomplete and can come out as a
-                                        ' trailing '?'.
-                                        sName = System.Text.Encoding.Default.GetString(zb)
+                                        sName = System.Text.Encoding.BigEndianUnicode.GetString(zb)
                                     Else
                                         'Ansi? "T.h.e. Q.u.i.c.k. B.r.o.w.n. ..." )
                                         sName = System.Text.Encoding.Default.GetString(zb)
@@ -875,8 +876,9 @@ Public Class cTrueTypeInfo
                         ' RefreshFontInfo still returns True.
                         Try
                             ' Length picks the layout: 78, 86 and 96 bytes are versions 0, 1 and
-                            ' 3. Any other length reads nothing, and the style and embedding
-                            ' results then come from the metrics already held.
+                            ' 3; version 5's 100 bytes begin with the version 3 layout. Any other
+                            ' length reads nothing, and the style and embedding results then come
+                            ' from the metrics already held.
                             Select Case Table(REC).Length
                                 Case 78
                                     'V0: there are 78 bytes in this table
@@ -899,7 +901,7 @@ Public Class cTrueTypeInfo
                                     m_Metrics1.fsType = CShort(ToLittleEndianI(m_Metrics1.fsType))
                                     mMetricsVersion = ttfMetricsVersion.Version1
                                     m_PanoseFamily.NumericValue = CType(m_Metrics1.panose(0), PanoseFamilyType.enPanoseFamily)
-                                Case 96
+                                Case 96, 100
                                     'V3: there are 96 bytes in this table
                                     m_Metrics3.Initialize()
 

@@ -70,6 +70,8 @@ Public Class cTypeOneInfo
             _MetricFileSizeBytes = My.Computer.FileSystem.GetFileInfo(_PFMFile).Length
             If _MetricFileSizeBytes = 0 Then
                 Reset()
+                _PFBFile = ""
+                _FontFileSizeBytes = 0
                 Exit Property
             End If
             ' The font file is expected beside the metric file with the same base name, so "a.pfm"

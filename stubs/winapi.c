@@ -16,10 +16,10 @@ int GetSystemDefaultLCID(void)
 
 /* The number of fonts loaded: 1 when every '|'-separated path in the argument names a readable
  * file, else 0. A Type 1 font comes as "pfm|pfb". */
-static long fonts_in(const char *files)
+static int fonts_in(const char *files)
 {
     char *copy, *part, *rest;
-    long loaded = 1;
+    int loaded = 1;
 
     if (files == NULL || *files == '\0')
         return 0;
@@ -31,12 +31,12 @@ static long fonts_in(const char *files)
     return loaded;
 }
 
-long AddFontResourceA(const char *files)
+int AddFontResourceA(const char *files)
 {
     return fonts_in(files);
 }
 
-long RemoveFontResourceA(const char *files)
+int RemoveFontResourceA(const char *files)
 {
     return fonts_in(files);
 }

@@ -10,6 +10,8 @@ Public Class WatchTests
 
     Private Const TrueTypeFont As String = "/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf"
     Private Const OpenTypeFont As String = "/usr/share/fonts/opentype/freefont/FreeSans.otf"
+    Private Const SerifBoldFont As String = "/usr/share/fonts/truetype/dejavu/DejaVuSerif-Bold.ttf"
+    Private Const SerifFont As String = "/usr/share/fonts/truetype/dejavu/DejaVuSerif.ttf"
 
     Private Shared Function FontsKey(Optional ByVal type1 As Boolean = False) As RegistryKey
         Return Registry.LocalMachine.OpenSubKey("software\microsoft\windows nt\currentversion\" & If(type1, "type 1 installer\type 1 fonts", "fonts"))
@@ -43,6 +45,28 @@ Public Class WatchTests
             w.Write(128)
             w.Write(0L)
             w.Write(names)
+        End Using
+        Return target
+    End Function
+
+    ''' <summary>
+    ''' A font collection holding one font: the 12-byte header and the font's offset, 16, then the
+    ''' font, whose table offsets now count from the start of the collection.
+    ''' </summary>
+    Private Function DropCollection(ByVal font As String, ByVal name As String) As String
+        Dim data() As Byte = IO.File.ReadAllBytes(font)
+        For i As Integer = 0 To data(4) * 256 + data(5) - 1
+            Dim at As Integer = 12 + 16 * i + 8
+            Dim offset As Integer = ((data(at) * 256 + data(at + 1)) * 256 + data(at + 2)) * 256 + data(at + 3) + 16
+            For b As Integer = 0 To 3
+                data(at + b) = CByte((offset >> (24 - 8 * b)) And &HFF)
+            Next
+        Next
+        Dim target As String = Path.Combine(_folder, name)
+        Using w As New BinaryWriter(IO.File.Create(target))
+            w.Write(Text.Encoding.ASCII.GetBytes("ttcf"))
+            w.Write(New Byte() {0, 1, 0, 0, 0, 0, 0, 1, 0, 0, 0, 16})
+            w.Write(data)
         End Using
         Return target
     End Function
@@ -104,21 +128,29 @@ Public Class WatchTests
             Dim otf As String = Drop(OpenTypeFont)
             Dim pfm As String = DropPfm("TestType1", "TestType1-Regular")
             Drop(TrueTypeFont, "TestType1.pfb")
-            run.WaitForLog("3 fonts installed.")
+            ' A file name that ends another installed font's file name.
+            Dim inside As String = Drop(SerifBoldFont, "Sans.ttf")
+            Dim ttc As String = DropCollection(SerifFont, "Serif.ttc")
+            run.WaitForLog("5 fonts installed.")
             Dim log As String = run.Log
             Assert.Contains("Face name: DejaVu Sans", log)
             Assert.Contains("Face name: TestType1-Regular", log)
+            Assert.Contains("Face name: DejaVu Serif", log)
             Assert.True(IO.File.Exists(Path.Combine(sFontFolder, "DejaVuSans.ttf")))
             Assert.True(IO.File.Exists(Path.Combine(sFontFolder, "TestType1.pfb")))
             Assert.Equal("DejaVuSans.ttf", FontsKey().GetValue("DejaVu Sans (TrueType)"))
             Assert.Equal("FreeSans.otf", FontsKey().GetValue("FreeSans (OpenType)"))
+            Assert.Equal("Sans.ttf", FontsKey().GetValue("DejaVu Serif Bold (TrueType)"))
+            Assert.Equal("Serif.ttc", FontsKey().GetValue("DejaVu Serif (TrueType)"))
             Assert.Equal(New String() {"T", "testtype1.pfm", "testtype1.pfb"}, FontsKey(True).GetValue("TestType1-Regular"))
 
+            IO.File.Delete(inside)
             IO.File.Delete(ttf)
             IO.File.Delete(otf)
             IO.File.Delete(pfm)
             IO.File.Delete(Path.ChangeExtension(pfm, ".pfb"))
-            run.WaitForLog("3 fonts uninstalled.")
+            IO.File.Delete(ttc)
+            run.WaitForLog("5 fonts uninstalled.")
             Assert.False(IO.File.Exists(Path.Combine(sFontFolder, "DejaVuSans.ttf")))
             Assert.False(IO.File.Exists(Path.Combine(sFontFolder, "TestType1.pfm")))
             Assert.Null(FontsKey().GetValue("DejaVu Sans (TrueType)"))
