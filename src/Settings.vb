@@ -150,23 +150,26 @@ Public Class Settings
             Dim rXml As New XmlTextReader(FilePath)
             ' No external resources are resolved while reading.
             rXml.XmlResolver = Nothing
-            While rXml.Read()
-                ' Any add element counts, whatever its nesting, and a later duplicate key wins. An
-                ' add element without a key attribute throws, because Hashtable rejects a Nothing
-                ' key.
-                If rXml.NodeType = XmlNodeType.Element And rXml.Name = "add" Then
-                    _list(rXml.GetAttribute("key")) = rXml.GetAttribute("value")
-                End If
-            End While
-            rXml.Close()
+            Try
+                While rXml.Read()
+                    ' Any add element counts, whatever its nesting, and a later duplicate key wins.
+                    ' An add element without a key attribute throws, because Hashtable rejects a
+                    ' Nothing key. The reader is closed all the same.
+                    If rXml.NodeType = XmlNodeType.Element And rXml.Name = "add" Then
+                        _list(rXml.GetAttribute("key")) = rXml.GetAttribute("value")
+                    End If
+                End While
+            Finally
+                rXml.Close()
+            End Try
         End If
 
     End Sub
 
     ' Writes list collection to config file
     Public Sub Write()
-        ' Replaces the whole file. Values are written with ToString, so after a reload every value
-        ' is a string, and a value of Nothing throws here.
+        ' Replaces the whole file. Values are written as text, so after a reload every value is a
+        ' string, and a value of Nothing is written as an empty string.
         Dim oXmlWriter As XmlTextWriter = New XmlTextWriter(FilePath, Nothing)
         oXmlWriter.Formatting = Formatting.Indented
         oXmlWriter.WriteStartElement("configuration")
@@ -180,7 +183,7 @@ Public Class Settings
             oXmlWriter.WriteString(enu.Key.ToString)
             oXmlWriter.WriteEndAttribute()
             oXmlWriter.WriteStartAttribute("value", Nothing)
-            oXmlWriter.WriteString(enu.Value.ToString)
+            oXmlWriter.WriteString(Convert.ToString(enu.Value))
             oXmlWriter.WriteEndAttribute()
             oXmlWriter.WriteEndElement()
         End While
@@ -193,11 +196,12 @@ Public Class Settings
     ' Deletes the config file and read again
     Public Sub RestoreDefaults()
         Try
-            ' Only the file currently in use is deleted. Read then reloads the defaults, and any
-            ' failure is ignored.
+            ' Only the file currently in use is deleted. Read then reloads the defaults. A failure
+            ' reaches the caller, whose old values are still in place.
             File.Delete(FilePath)
             Read()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

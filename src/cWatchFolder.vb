@@ -71,7 +71,8 @@ Public Class cWatchFolder
         StopWatch()
       End If
       _folder = value
-      oWatch.Path = value
+      ' The watcher takes only a folder that exists; StartWatch reports a missing one.
+      If Directory.Exists(value) Then oWatch.Path = value
     End Set
   End Property
 

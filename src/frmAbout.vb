@@ -74,6 +74,9 @@ Public Class frmAbout
 
         ' Draw gradient border.
         g.FillRectangle(lgBrush, New Rectangle(0, Height - (nReleaseBoxHeight + nBorderWidth), Width, 5))
+        boxBrush.Dispose()
+        rightBrush.Dispose()
+        lgBrush.Dispose()
 
     End Sub
 

@@ -31,8 +31,8 @@ Public Class frmMain
     Private sLogText As String = ""
     Private nPrevWindowState As FormWindowState = FormWindowState.Normal
     ''' <summary>
-    ''' Holds FileEntry objects in arrival order. ProcessFiles handles them all and then empties the
-    ''' list.
+    ''' Holds FileEntry objects in arrival order. ProcessFiles handles those queued when it starts
+    ''' and then removes them; later arrivals wait for the next round.
     ''' </summary>
     Private aFiles As New ArrayList
     ''' <summary>
@@ -253,7 +253,8 @@ Public Class frmMain
         g.DrawLine(shadowPen, 0, menuLine, Me.ClientRectangle.Width, menuLine)
         g.DrawLine(whitePen, 0, statusLine, Me.ClientRectangle.Width, statusLine)
 
-        g.Dispose()
+        shadowPen.Dispose()
+        whitePen.Dispose()
     End Sub
 
 #End Region
@@ -374,13 +375,15 @@ Public Class frmMain
     End Sub
 
     Private Sub rdoStart_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoStart.CheckedChanged
-        If rdoStart.Checked Then
+        ' Only a stopped watch starts: the tray menu checks the button after starting the watch.
+        If rdoStart.Checked And nStatus = MonitorStatus.Stopped Then
             StartMonitor()
         End If
     End Sub
 
     Private Sub rdoStop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoStop.CheckedChanged
-        If rdoStop.Checked Then
+        ' SetFormState checks the disabled button when there is no folder to watch: nothing stops.
+        If rdoStop.Checked And rdoStop.Enabled Then
             StopMonitor()
         End If
     End Sub
@@ -511,8 +514,8 @@ Public Class frmMain
             Case MonitorStatus.NoFolder
                 sText = "Please select a folder to watch."
                 nColor = Drawing.Color.Red
-                ' Setting Checked raises CheckedChanged when the value changes. Checking rdoStop
-                ' calls StopMonitor, which enters SetFormState again.
+                ' Setting Checked raises CheckedChanged when the value changes. rdoStop is
+                ' disabled first, so checking it does not call StopMonitor.
                 rdoStart.Checked = False
                 rdoStart.Enabled = False
                 rdoStop.Checked = False
@@ -727,9 +730,9 @@ Public Class frmMain
                 If nResult = MsgBoxResult.No Then
                     sMessage = "Font processing canceled by user."
                     UpdateLog(sMessage)
-                    ' Answering No discards the whole queue. Nothing is installed or uninstalled,
-                    ' and those files are not queued again.
-                    aFiles.Clear()
+                    ' Answering No discards the files counted above. Nothing is installed or
+                    ' uninstalled, and those files are not queued again.
+                    aFiles.RemoveRange(0, nFileCount)
                     dFontManager = Nothing
                     Exit Sub
                 End If
@@ -747,7 +750,8 @@ Public Class frmMain
         ' Set FontManager properties.
         dFontManager.bCopyToFontsFolder = True
 
-        For Each aFileToChange In aFiles
+        ' A copy: files that arrive while these are processed are queued behind them.
+        For Each aFileToChange In aFiles.GetRange(0, nFileCount).ToArray()
 
             ' Increment the file counter.
             nFileNumber += 1
@@ -847,8 +851,8 @@ Public Class frmMain
 
         Next
 
-        ' Remove all processed entries.
-        aFiles.Clear()
+        ' Remove the processed entries.
+        aFiles.RemoveRange(0, nFileCount)
 
         ' Update the status drop down.
         If nAdded > 0 Then

@@ -77,33 +77,38 @@ Public Class frmOptions
         oGlobal.Settings.SetValue(SettingKey.MonitorOnStartup, chkStartWatch.Checked)
         oGlobal.Settings.SetValue(SettingKey.LoadWithWindows, chkAutoStart.Checked)
 
-        ' Set the Run on startup value.
-        If chkAutoStart.Checked = True Then
-            ' Add value data.
-            regLocalMachine = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\microsoft\windows\currentversion\run", True)
+        ' Set the Run on startup value. A user who may not write the machine's Run key is told so,
+        ' and the other settings are still saved.
+        Try
+            If chkAutoStart.Checked = True Then
+                ' Add value data.
+                regLocalMachine = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\microsoft\windows\currentversion\run", True)
 
-            ' Set the value.
-            regLocalMachine.SetValue(regValue, regData)
+                ' Set the value.
+                regLocalMachine.SetValue(regValue, regData)
 
-            ' Close the key.
-            regLocalMachine.Close()
-        Else
-            ' We need to delete the value.
-            ' Open the key.
-            regLocalMachine = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\microsoft\windows\currentversion\run", True)
+                ' Close the key.
+                regLocalMachine.Close()
+            Else
+                ' We need to delete the value.
+                ' Open the key.
+                regLocalMachine = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("software\microsoft\windows\currentversion\run", True)
 
-            ' Get the names of the values.
-            regNames = regLocalMachine.GetValueNames
+                ' Get the names of the values.
+                regNames = regLocalMachine.GetValueNames
 
-            ' Check if our value name exists.
-            If Array.IndexOf(regNames, regValue) > -1 Then
-                ' The value name exists. Delete it.
-                regLocalMachine.DeleteValue(regValue)
+                ' Check if our value name exists.
+                If Array.IndexOf(regNames, regValue) > -1 Then
+                    ' The value name exists. Delete it.
+                    regLocalMachine.DeleteValue(regValue)
+                End If
+
+                ' Clean up.
+                regLocalMachine.Close()
             End If
-
-            ' Clean up.
-            regLocalMachine.Close()
-        End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, oGlobal.appName)
+        End Try
 
         ' Save the event warning information.
         oGlobal.Settings.SetValue(SettingKey.ManyFontsWarning, chkWarning.Checked)

@@ -6,6 +6,7 @@ Module modGeneric
     ' Reads the current user's Shell Folders key, not a machine-wide setting.
     oKey = oReg.OpenSubKey("software\microsoft\windows\currentversion\explorer\shell folders")
     s = oKey.GetValue("Fonts")
+    oKey.Close()
     Return s
   End Function
 
@@ -15,7 +16,7 @@ Module modGeneric
     ' Only direct children of the form are set. Nested controls follow their parent's font unless
     ' they set their own.
     For Each oControl In pForm.Controls
-      oControl.Font = System.Drawing.SystemFonts.DialogFont
+      oControl.Font = New System.Drawing.Font(pFontName, System.Drawing.SystemFonts.DialogFont.Size)
     Next
     pForm.Refresh()
 

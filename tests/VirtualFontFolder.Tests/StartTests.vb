@@ -9,7 +9,9 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartShowsTheMainWindowAndASecondStartRaisesIt()
+        oGlobal.Settings.SetValue(SettingKey.UserInterFaceFont, "DejaVu Serif")
         Using run As New ProgramRun()
+            Assert.Equal("DejaVu Serif", run.Ui(Function() run.Main.txtLog.Font.Name))
             Dim log As String = run.Log
             Assert.Contains("Application start: ", log)
             Assert.Contains("Unlicensed evaluation copy", log)

@@ -118,6 +118,9 @@ Public Class WatchTests
         oGlobal.Settings.SetValue(SettingKey.RemoteFolder, Path.Combine(_folder, "missing"))
         Using run As New ProgramRun()
             Assert.Contains("Cannot start watch: Specified folder does not exist.", run.Log)
+            Assert.DoesNotContain("Watching stopped: ", run.Log)
+            Assert.False(run.Ui(Function() run.Main.rdoStart.Enabled))
+            Assert.Equal("Please select a valid folder to watch.", run.Ui(Function() run.Main.txtStatus.Text))
         End Using
     End Sub
 
@@ -194,8 +197,13 @@ Public Class WatchTests
 
             Drop(TrueTypeFont, "Copy.ttf")
             Drop(OpenTypeFont, "Copy.otf")
+            ProgramRun.WaitFor(Function() ProgramRun.OpenForm(Of Form)("MessageBoxForm"))
+            ' A font that arrives while the question is open waits for the next round.
+            Dim late As String = Drop(SerifFont)
+            run.WaitForLog("New file: " & late)
             run.AnswerMessage(DialogResult.Yes)
             run.WaitForLog("2 fonts installed.")
+            run.WaitForLog("1 font installed.")
             IO.File.Delete(Path.Combine(_folder, "Copy.ttf"))
             IO.File.Delete(Path.Combine(_folder, "Copy.otf"))
             run.AnswerMessage(DialogResult.Yes)
