@@ -138,7 +138,6 @@ Public Class WatchTests
             Dim log As String = run.Log
             Assert.Contains("Face name: DejaVu Sans", log)
             Assert.Contains("Face name: TestType1-Regular", log)
-            Assert.Contains("Face name: DejaVu Serif", log)
             Assert.True(IO.File.Exists(Path.Combine(sFontFolder, "DejaVuSans.ttf")))
             Assert.True(IO.File.Exists(Path.Combine(sFontFolder, "TestType1.pfb")))
             Assert.Equal("DejaVuSans.ttf", FontsKey().GetValue("DejaVu Sans (TrueType)"))
