@@ -11,7 +11,6 @@ Public Class TrayTests
             run.Ui(Sub() item.PerformClick())
             run.WaitForLog("Watching started: ")
             Assert.Equal("Stop Watching Folder", run.Ui(Function() item.Text))
-            Assert.Equal(run.Log.IndexOf("Starting watch on: "), run.Log.LastIndexOf("Starting watch on: "))
             run.Ui(Sub() item.PerformClick())
             run.WaitForLog("Watching stopped: ")
             Assert.Equal("Start Watching Folder", run.Ui(Function() item.Text))

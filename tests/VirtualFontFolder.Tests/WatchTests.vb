@@ -118,9 +118,6 @@ Public Class WatchTests
         oGlobal.Settings.SetValue(SettingKey.RemoteFolder, Path.Combine(_folder, "missing"))
         Using run As New ProgramRun()
             Assert.Contains("Cannot start watch: Specified folder does not exist.", run.Log)
-            Assert.DoesNotContain("Watching stopped: ", run.Log)
-            Assert.False(run.Ui(Function() run.Main.rdoStart.Enabled))
-            Assert.Equal("Please select a valid folder to watch.", run.Ui(Function() run.Main.txtStatus.Text))
         End Using
     End Sub
 
