@@ -12,11 +12,12 @@ Module modGeneric
 
   Public Sub SetFormFont(ByVal pForm As Windows.Forms.Form, ByVal pFontName As String)
     Dim oControl As Windows.Forms.Control
+    Dim oFont As New System.Drawing.Font(pFontName, System.Drawing.SystemFonts.DialogFont.Size)
 
     ' Only direct children of the form are set. Nested controls follow their parent's font unless
     ' they set their own.
     For Each oControl In pForm.Controls
-      oControl.Font = New System.Drawing.Font(pFontName, System.Drawing.SystemFonts.DialogFont.Size)
+      oControl.Font = oFont
     Next
     pForm.Refresh()
 
