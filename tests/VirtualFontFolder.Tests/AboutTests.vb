@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 11: the about box, and its way to the licence key dialog.
+''' The about box, and its way to the licence key dialog.
 ''' </summary>
 Public Class AboutTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 13: the help file, opened at its topic through the viewer that MONO_HELP_VIEWER names.
+''' The help file, opened at its topic through the viewer that MONO_HELP_VIEWER names.
 ''' </summary>
 Public Class HelpTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 8: Hide Log and Show Log, and Clear Event Log, which asks first.
+''' Hide Log and Show Log, and Clear Event Log, which asks first.
 ''' </summary>
 Public Class LogTests
 

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Job 9: Application > Options... shows the saved settings, OK saves them, Cancel does not, and a
+''' Application > Options... shows the saved settings, OK saves them, Cancel does not, and a
 ''' bad warning count keeps the dialog open.
 ''' </summary>
 Public Class OptionsTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1, 2 and 15: start, start minimized, and exit.
+''' Start, start minimized, and exit.
 ''' </summary>
 Public Class StartTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 10: minimizing to the tray, and the tray icon's double-click and menu.
+''' Minimizing to the tray, and the tray icon's double-click and menu.
 ''' </summary>
 Public Class TrayTests
     Inherits WatchedFolder

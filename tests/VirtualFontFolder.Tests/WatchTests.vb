@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 3 to 7: the folder to watch, start and stop, installing and uninstalling the fonts that
+''' The folder to watch, start and stop, installing and uninstalling the fonts that
 ''' come and go in it, and the many-fonts warning. Real files in a watched folder, the stand-in's
 ''' Fonts folder and registry.
 ''' </summary>
