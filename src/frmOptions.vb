@@ -158,7 +158,7 @@ Public Class frmOptions
         Dim sTest As String
 
         ' Perform some validation checks.
-        sTest = CStr(txtWarningCount.Text)
+        sTest = txtWarningCount.Text
         bParse = True
         Try
             iItems = CInt(sTest)
