@@ -61,6 +61,13 @@ Friend NotInheritable Class ProgramRun
 
     ''' <summary>The message loop has nothing left to do once the main window is up.</summary>
     Private Sub Idle(ByVal sender As Object, ByVal e As EventArgs)
+        If _main IsNot Nothing AndAlso _main.IsDisposed Then
+            ' Mono ends the loop with a quit message, which is lost when the close runs inside a
+            ' DoEvents call, which the program's timer makes every second: the loop is told again.
+            App.ApplicationContext.MainForm = Nothing
+            Application.ExitThread()
+            Return
+        End If
         Dim form As frmMain = Application.OpenForms.OfType(Of frmMain).LastOrDefault()
         If form IsNot Nothing AndAlso form.Visible AndAlso form.IsHandleCreated AndAlso Not form.IsDisposed Then
             _main = form
