@@ -212,7 +212,7 @@ Public Class cFontManager
     ''' </summary>
     Public Function InstallTruetype() As FontManagerResult
         Dim result As New FontManagerResult
-        Dim bAdded As Long
+        Dim lAdded As Long
         Dim FontFileCopy As String = ""
         Dim key As String = ""
         Dim FontCheck As String = ""
@@ -249,8 +249,8 @@ Public Class cFontManager
         End If
 
         ' next add the font resource
-        bAdded = AddFontResource(FontFileCopy)
-        If bAdded > 0 Then
+        lAdded = AddFontResource(FontFileCopy)
+        If lAdded > 0 Then
 
             ' first determine registry value, to add via AddFontRegistryEntry below
             If _CopyToFontsFolder Then
