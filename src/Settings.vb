@@ -195,14 +195,10 @@ Public Class Settings
 
     ' Deletes the config file and read again
     Public Sub RestoreDefaults()
-        Try
-            ' Only the file currently in use is deleted. Read then reloads the defaults. A failure
-            ' reaches the caller, whose old values are still in place.
-            File.Delete(FilePath)
-            Read()
-        Catch ex As Exception
-            Throw
-        End Try
+        ' Only the file currently in use is deleted. Read then reloads the defaults. A failed
+        ' delete reaches the caller, whose old values are still in place.
+        File.Delete(FilePath)
+        Read()
     End Sub
 
     ' Initializes the file path of the %appdata%\appName dir and xml config file.
